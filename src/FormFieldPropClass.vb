@@ -1,0 +1,375 @@
+Option Strict Off
+Option Explicit On
+
+
+Imports LMWebCreatorKernelRes9
+Imports LMHypKernelWrp9
+Imports KernelManageObject
+Imports System.ComponentModel
+Imports System.Windows.Forms
+Imports System.Windows.Forms.Design
+Imports System.Drawing
+Imports System.Drawing.Design
+
+''' <summary>
+''' Wraps a form field for the property grid so that only the settings that fit the field's kind are
+''' shown; m_ff is the field object whose lists and values the editors read and write.
+''' </summary>
+Public Class FormFieldPropertyClass
+    Inherits ClassBasePropertiesObject
+    Public m_ff As OBJFField
+
+    Sub New(ByVal objet As LMHypKernelWrp9.CLMObject, ByVal manobjet As KernelManageObject.CLMManageObject)
+        MyBase.New()
+        MyBase.SetObjectBase(objet)
+        m_ff = manobjet
+    End Sub
+
+    Overrides Sub Init(ByVal _kernel As Object, ByVal _propertygrid As System.Windows.Forms.PropertyGrid)
+        MyBase.Init(_kernel, _propertygrid)
+    End Sub
+
+    ''' <summary>
+    ''' Filters the base properties by field kind: Value is hidden for list and combo boxes, which
+    ''' use Items instead; Size and MaxChars apply to single-line text only, and Cols and Rows to
+    ''' multi-line text only. Any property not named in a case is always added.
+    ''' </summary>
+    Private Sub AddProp(ByVal globalizedProps As PropertyDescriptorCollection, ByVal baseprops As System.ComponentModel.PropertyDescriptorCollection)
+
+        For Each prop As PropertyDescriptor In baseprops
+            Select Case prop.Name
+                Case "Value"
+                    If (m_ff.m_type <> OBJFField.EFormType.TYPE_INPUTLISTBOX And m_ff.m_type <> OBJFField.EFormType.TYPE_INPUTCOMBOBOX) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+
+                Case "InitialyCheck"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTRADIOBOX Or m_ff.m_type = OBJFField.EFormType.TYPE_INPUTCHECKBOX) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "AllowMultiSelect"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTLISTBOX) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "Items"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTLISTBOX Or m_ff.m_type = OBJFField.EFormType.TYPE_INPUTCOMBOBOX) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "NBLines"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTLISTBOX) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "Size"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTTEXT And Not m_ff.m_multilines) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "MaxChars"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTTEXT And Not m_ff.m_multilines) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "Cols"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTTEXT And m_ff.m_multilines) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "Rows"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTTEXT And m_ff.m_multilines) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "Action"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTBUTTON) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "TextType"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTTEXT) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "Empty"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTTEXT) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "MustAlpha"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTTEXT) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "MustDigit"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTTEXT) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case "MustMail"
+                    If (m_ff.m_type = OBJFField.EFormType.TYPE_INPUTTEXT) Then
+                        globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+                    End If
+
+                Case Else
+                    globalizedProps.Add(New GlobalizedBaseObjectPropertyDescriptor(prop, m_object))
+            End Select
+        Next
+    End Sub
+
+    Overrides Function DerivedClassGetPropertiesParam(ByVal attributes() As Attribute) As PropertyDescriptorCollection
+        ' The filtered list is built on the first call and reused, so it reflects m_type and
+        ' m_multilines as they were then, and a later call's attributes are ignored until
+        ' globalizedProps is cleared. Both overloads fill the same cache.
+        If globalizedProps Is Nothing Then
+            Dim baseprops As System.ComponentModel.PropertyDescriptorCollection = TypeDescriptor.GetProperties(Me, attributes, True)
+            globalizedProps = New System.ComponentModel.PropertyDescriptorCollection(Nothing)
+            AddProp(globalizedProps, baseprops)
+        End If
+        Return globalizedProps
+    End Function
+
+    ''' <summary>
+    ''' méthode qui définit les propriétés à afficher
+    ''' </summary>
+    Overrides Function DerivedClassGetProperties() As PropertyDescriptorCollection
+        If globalizedProps Is Nothing Then
+            Dim baseprops As System.ComponentModel.PropertyDescriptorCollection = TypeDescriptor.GetProperties(Me, True)
+            globalizedProps = New System.ComponentModel.PropertyDescriptorCollection(Nothing)
+            AddProp(globalizedProps, baseprops)
+        End If
+        Return globalizedProps
+    End Function
+
+    ''' <summary>
+    ''' These Overloads properties shadow the base ones so the grid hides them or shows them
+    ''' read-only under CAT_OPTIONS; the values still come from the base.
+    ''' </summary>
+    <Browsable(False)> _
+    Public Overloads ReadOnly Property Maximize() As Boolean
+        Get
+            Return MyBase.Maximize
+        End Get
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_OPTIONS")> _
+    Public Overloads ReadOnly Property Width() As Integer
+        Get
+            Return MyBase.Width
+        End Get
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_OPTIONS")> _
+    Public Overloads ReadOnly Property Height() As Integer
+        Get
+            Return MyBase.Height
+        End Get
+    End Property
+
+    <Browsable(False)> _
+    Public Overloads ReadOnly Property Link() As LMWebCreatorKernelRes9.CLink
+        Get
+            Return MyBase.Link
+        End Get
+    End Property
+
+    <Browsable(False)> _
+    Public Overloads ReadOnly Property ToolTip() As String
+        Get
+            Return MyBase.ToolTip
+        End Get
+    End Property
+
+    <Browsable(False)> _
+    Public Overloads ReadOnly Property RollOver() As String
+        Get
+            Return MyBase.RollOver
+        End Get
+    End Property
+
+    <Browsable(False)> _
+    Public Overloads ReadOnly Property Event_Action() As String
+        Get
+            Return MyBase.Event_Action
+        End Get
+    End Property
+End Class
+
+Public Class OwnerFormChoice : Inherits StringConverter
+
+    ' Offers a list of standard values.
+    Public Overrides Function GetStandardValuesSupported( _
+            ByVal context As ITypeDescriptorContext) As Boolean
+        Return True
+    End Function
+
+    ' The list of standard values is exhaustive.
+    Public Overrides Function GetStandardValuesExclusive( _
+            ByVal context As ITypeDescriptorContext) As Boolean
+        Return True
+    End Function
+
+    ' Return the list of standard values.
+    Public Overrides Function GetStandardValues( _
+    ByVal context As ITypeDescriptorContext) As _
+    StandardValuesCollection
+        Dim str() As String
+        Dim m_ff As FormFieldPropertyClass
+
+        ' With several objects selected the grid passes an array, and only the first element
+        ' supplies the form list. An empty array would fail on GetValue(0).
+        If TypeOf context.Instance Is System.Array Then
+            With CType(context.Instance, System.Array)
+                m_ff = CType(.GetValue(0), FormFieldPropertyClass)
+            End With
+        Else
+            m_ff = CType(context.Instance, FormFieldPropertyClass)
+        End If
+        m_ff.m_ff.LoadListFormName(str)
+        Return New StandardValuesCollection(str)
+    End Function
+End Class
+
+Public Class VariableChoice : Inherits StringConverter
+
+    ' Offers a list of standard values.
+    Public Overrides Function GetStandardValuesSupported( _
+            ByVal context As ITypeDescriptorContext) As Boolean
+        Return True
+    End Function
+
+    ' The list of standard values is not exhaustive.
+    Public Overrides Function GetStandardValuesExclusive( _
+            ByVal context As ITypeDescriptorContext) As Boolean
+        ' Not exclusive, so a variable name that is not in the list can still be typed.
+        Return False
+    End Function
+
+    ' Return the list of standard values.
+    Public Overrides Function GetStandardValues( _
+    ByVal context As ITypeDescriptorContext) As _
+    StandardValuesCollection
+        Dim m_ff As FormFieldPropertyClass
+        If TypeOf context.Instance Is System.Array Then
+            With CType(context.Instance, System.Array)
+                m_ff = CType(.GetValue(0), FormFieldPropertyClass)
+            End With
+        Else
+            m_ff = CType(context.Instance, FormFieldPropertyClass)
+        End If
+        Dim strarray() As String
+        m_ff.m_ff.LoadListVariable(strarray)
+        Return New StandardValuesCollection(strarray)
+    End Function
+End Class
+
+
+''' <summary>
+''' Offers no standard values, so the exclusive setting has no effect; the text stays editable.
+''' </summary>
+Public Class ItemsNoEditableConverter : Inherits StringConverter
+
+    ' Offers no list of standard values.
+    Public Overrides Function GetStandardValuesSupported( _
+            ByVal context As ITypeDescriptorContext) As Boolean
+        Return False
+    End Function
+
+    ' The list of standard values is exhaustive.
+    Public Overrides Function GetStandardValuesExclusive( _
+            ByVal context As ITypeDescriptorContext) As Boolean
+        Return True
+    End Function
+End Class
+
+
+Public Class CItemsEditor : Inherits UITypeEditor
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Overrides Function GetEditStyle( _
+                    ByVal context As ITypeDescriptorContext) _
+                    As UITypeEditorEditStyle
+
+        ' Multi-selection gets no editor because EditValue casts context.Instance to a single
+        ' FormFieldPropertyClass.
+        If TypeOf (context.Instance) Is System.Array Then
+            Return UITypeEditorEditStyle.None
+        Else
+            Return UITypeEditorEditStyle.DropDown
+        End If
+    End Function
+
+    Public Overrides Function EditValue( _
+    ByVal context As ITypeDescriptorContext, _
+    ByVal provider As IServiceProvider, _
+    ByVal value As Object) _
+    As Object
+        Dim i As Integer
+        Dim Objvararray As String
+        Dim objectordre As Object
+        Dim valuevar As String
+        Dim m_ff As OBJFField
+        Dim listvalue() As OBJFField.CValue
+
+        Dim m_formPropClass As FormFieldPropertyClass
+
+        m_formPropClass = CType(context.Instance, FormFieldPropertyClass)
+        m_ff = m_formPropClass.m_ff
+        Dim edSvc As IWindowsFormsEditorService = _
+            CType(provider.GetService(GetType( _
+            IWindowsFormsEditorService)),  _
+                  IWindowsFormsEditorService)
+        ' Starts from the field's current items and multi-select setting, so the list shown
+        ' matches what is stored.
+        Dim selectFonts As New UCItems(m_formPropClass.m_kernel)
+        selectFonts.Init(edSvc, m_ff.m_ListValue)
+        selectFonts.m_allowmultiselect = m_ff.m_allowmultiselect
+
+        Dim uti As New LMWebCreatorKernelRes9.PositionDlgInPropertygrid
+        uti.Position(m_formPropClass.m_propertygrid, selectFonts)
+
+        edSvc.ShowDialog(selectFonts)
+        If selectFonts.DialogResult = System.Windows.Forms.DialogResult.OK Then
+            ' The undo step opens only after OK and before m_ListValue is replaced, so it records
+            ' the old items; UndoPropertyMarkEnd below closes it. On cancel neither the list nor
+            ' the undo stack changes.
+            m_formPropClass.m_kernel.PushUndoModifyObject(m_ff, True)
+
+            ' One entry per row of the drop-down: 3 rows give indices 0 to 2, and 0 rows give an
+            ' empty array, which clears the items.
+            ReDim listvalue(selectFonts.CheckedListBoxCombo.Items.Count - 1)
+
+            For i = 0 To selectFonts.CheckedListBoxCombo.Items.Count - 1 Step 1
+                ' Each row's text is split into its value and associated value, and the row's
+                ' position keeps the item order.
+                objectordre = selectFonts.CheckedListBoxCombo.Items(i)
+                selectFonts.GetValueAndAssValueFormString(CStr(objectordre), valuevar, Objvararray)
+                listvalue(i).m_value = valuevar
+                listvalue(i).m_associatevalue = Objvararray
+                ' Only a fully checked row counts as selected; an indeterminate row is stored as
+                ' not selected.
+                If selectFonts.CheckedListBoxCombo.GetItemCheckState(i) = CheckState.Checked Then
+                    listvalue(i).m_selected = True
+                Else
+                    listvalue(i).m_selected = False
+                End If
+            Next i
+            m_ff.m_ListValue = listvalue
+
+            ' Close the undo step first, then report the change and refresh the grid for this
+            ' object.
+            m_formPropClass.m_kernel.UndoPropertyMarkEnd(True)
+            m_formPropClass.m_kernel.ForceEventObjectModified()
+            m_formPropClass.m_kernel.ReflectPropertyChange(m_ff.ObjectName)
+        End If
+
+        ' The new items are written straight to m_ff, so the original value is returned and the
+        ' grid sees no value change; ReflectPropertyChange above refreshes the display.
+        Return value
+    End Function
+End Class

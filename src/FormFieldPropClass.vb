@@ -196,6 +196,213 @@ Public Class FormFieldPropertyClass
             Return MyBase.Event_Action
         End Get
     End Property
+
+    ''' <summary>
+    ''' How a text field takes its text, as the tab's single-line, multi-line and password radios
+    ''' set m_multilines and m_password.
+    ''' </summary>
+    Public Enum ETextType
+        TYPE_SINGLELINE = 1
+        TYPE_MULTILINES = 2
+        TYPE_PASSWORD = 3
+    End Enum
+
+    ''' <summary>
+    ''' The values of m_buttonaction.
+    ''' </summary>
+    Public Enum EButtonAction
+        TYPE_SUBMIT = 1
+        TYPE_RESET = 2
+    End Enum
+
+    <GlobalizedCategoryAttribute("CAT_FIELD"), TypeConverter(GetType(OwnerFormChoice))> _
+    Public Property OwnerForm() As String
+        Get
+            Return m_ff.m_OwnerForm
+        End Get
+        Set(ByVal value As String)
+            m_ff.m_OwnerForm = value
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_FIELD"), TypeConverter(GetType(VariableChoice))> _
+    Public Property Variable() As String
+        Get
+            Return m_ff.m_Variable
+        End Get
+        Set(ByVal value As String)
+            m_ff.m_Variable = value
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_FIELD")> _
+    Public Property Value() As String
+        Get
+            Return m_ff.m_Value
+        End Get
+        Set(ByVal value As String)
+            m_ff.m_Value = value
+            m_ff.RecalcFormField()
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_FIELD")> _
+    Public Property InitialyCheck() As Boolean
+        Get
+            Return m_ff.m_checked
+        End Get
+        Set(ByVal value As Boolean)
+            m_ff.m_checked = value
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_FIELD")> _
+    Public Property TextType() As ETextType
+        Get
+            If m_ff.m_password Then Return ETextType.TYPE_PASSWORD
+            If m_ff.m_multilines Then Return ETextType.TYPE_MULTILINES
+            Return ETextType.TYPE_SINGLELINE
+        End Get
+        Set(ByVal value As ETextType)
+            m_ff.m_password = (value = ETextType.TYPE_PASSWORD)
+            m_ff.m_multilines = (value = ETextType.TYPE_MULTILINES)
+            m_ff.RecalcFormField()
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_FIELD")> _
+    Public Property Action() As EButtonAction
+        Get
+            Return m_ff.m_buttonaction
+        End Get
+        Set(ByVal value As EButtonAction)
+            m_ff.m_buttonaction = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The items' shown values. The items change through CItemsEditor alone: text typed into the
+    ''' grid is not taken, and the setter is there so that the grid offers the editor's button.
+    ''' </summary>
+    <GlobalizedCategoryAttribute("CAT_FIELD"), Editor(GetType(CItemsEditor), GetType(UITypeEditor)), _
+        TypeConverter(GetType(ItemsNoEditableConverter))> _
+    Public Property Items() As String
+        Get
+            Return String.Join(", ", m_ff.m_ListValue.Select(Function(item) item.m_value))
+        End Get
+        Set(ByVal value As String)
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_OPTIONS")> _
+    Public Property AllowMultiSelect() As Boolean
+        Get
+            Return m_ff.m_allowmultiselect
+        End Get
+        Set(ByVal value As Boolean)
+            m_ff.m_allowmultiselect = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The rows that a list shows, kept in m_size as Size is for a text field.
+    ''' </summary>
+    <GlobalizedCategoryAttribute("CAT_OPTIONS")> _
+    Public Property NBLines() As Integer
+        Get
+            Return m_ff.m_size
+        End Get
+        Set(ByVal value As Integer)
+            m_ff.m_size = value
+            m_ff.RecalcFormField()
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_OPTIONS")> _
+    Public Property Size() As Integer
+        Get
+            Return m_ff.m_size
+        End Get
+        Set(ByVal value As Integer)
+            m_ff.m_size = value
+            m_ff.RecalcFormField()
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_OPTIONS")> _
+    Public Property MaxChars() As Integer
+        Get
+            Return m_ff.m_maxlength
+        End Get
+        Set(ByVal value As Integer)
+            m_ff.m_maxlength = value
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_OPTIONS")> _
+    Public Property Cols() As Integer
+        Get
+            Return m_ff.m_cols
+        End Get
+        Set(ByVal value As Integer)
+            m_ff.m_cols = value
+            m_ff.RecalcFormField()
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_OPTIONS")> _
+    Public Property Rows() As Integer
+        Get
+            Return m_ff.m_rows
+        End Get
+        Set(ByVal value As Integer)
+            m_ff.m_rows = value
+            m_ff.RecalcFormField()
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The "must not be empty" check, which the tab calls Required.
+    ''' </summary>
+    <GlobalizedCategoryAttribute("CAT_CHECKS")> _
+    Public Property Empty() As Boolean
+        Get
+            Return m_ff.m_required
+        End Get
+        Set(ByVal value As Boolean)
+            m_ff.m_required = value
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_CHECKS")> _
+    Public Property MustAlpha() As Boolean
+        Get
+            Return m_ff.m_mustalpha
+        End Get
+        Set(ByVal value As Boolean)
+            m_ff.m_mustalpha = value
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_CHECKS")> _
+    Public Property MustDigit() As Boolean
+        Get
+            Return m_ff.m_mustdigit
+        End Get
+        Set(ByVal value As Boolean)
+            m_ff.m_mustdigit = value
+        End Set
+    End Property
+
+    <GlobalizedCategoryAttribute("CAT_CHECKS")> _
+    Public Property MustMail() As Boolean
+        Get
+            Return m_ff.m_mustmail
+        End Get
+        Set(ByVal value As Boolean)
+            m_ff.m_mustmail = value
+        End Set
+    End Property
 End Class
 
 Public Class OwnerFormChoice : Inherits StringConverter
@@ -349,6 +556,7 @@ Public Class CItemsEditor : Inherits UITypeEditor
                 ' position keeps the item order.
                 objectordre = selectFonts.CheckedListBoxCombo.Items(i)
                 selectFonts.GetValueAndAssValueFormString(CStr(objectordre), valuevar, Objvararray)
+                listvalue(i) = New OBJFField.CValue()
                 listvalue(i).m_value = valuevar
                 listvalue(i).m_associatevalue = Objvararray
                 ' Only a fully checked row counts as selected; an indeterminate row is stored as

@@ -1,0 +1,117 @@
+Imports LMHypKernelWrp9
+
+Public Class TabFormFieldTests
+
+    ''' <summary>Shows the field's tab in a window, as the host fills its tab page.</summary>
+    Private Shared Function ShowTab(ByVal window As Form, ByVal field As OBJFField) As TabFormField
+        Dim tabs As New TabControl With {.Dock = DockStyle.Fill}
+        Dim page As New TabPage("Field")
+        tabs.TabPages.Add(page)
+        window.ClientSize = New Size(620, 360)
+        window.Controls.Add(tabs)
+        window.Show()
+        field.ShowTabElement(page)
+        Return page.Controls.OfType(Of TabFormField)().Single()
+    End Function
+
+    Private Shared Function ListField(ByVal kernel As CLMKernel) As OBJFField
+        Return AddField(kernel, "Input1", OBJFField.EFormType.TYPE_INPUTLISTBOX,
+            Sub(f) f.m_ListValue = {Item("Red", "1", True), Item("Blue", "", False), Item("Green", "", False)})
+    End Function
+
+    <Fact>
+    Public Sub InitFillsTheTabFromAListField()
+        Using window As New Form()
+            Dim tab As TabFormField = ShowTab(window, ListField(NewPage(True)))
+            Assert.Equal({"Red  [1]", "Blue", "Green"}, tab.CheckedListBoxListBox.Items.Cast(Of String)())
+            Assert.Equal({0}, tab.CheckedListBoxListBox.CheckedIndices.Cast(Of Integer)())
+            Assert.Equal("2", tab.TextBoxListSize.Text)
+            Assert.Equal("vInput1", tab.ComboBoxVariable.Text)
+            Assert.Equal("Form1", tab.ComboBoxOwnerForm.Text)
+            Assert.True(tab.RadioList.Checked)
+            Assert.True(tab.PanelListField.Visible)
+            Assert.False(tab.PanelTextField.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingAnotherKindShowsItsPanelAlone()
+        Dim kernel As CLMKernel = NewPage(True)
+        Dim field As OBJFField = AddField(kernel, "Input1", OBJFField.EFormType.TYPE_INPUTTEXT)
+        Using window As New Form()
+            Dim tab As TabFormField = ShowTab(window, field)
+            Assert.True(tab.PanelTextField.Visible)
+            Dim undo As Integer = kernel.UndoEntries.Count
+            tab.RadioList.Checked = True
+            Assert.Equal(OBJFField.EFormType.TYPE_INPUTLISTBOX, field.m_type)
+            Dim panels() As Panel = {tab.PanelTextField, tab.PanelListField, tab.PanelComboField, tab.PanelCheckField,
+                                     tab.PanelRadioField, tab.PanelHiddenField, tab.PanelButtonField}
+            Assert.Equal({tab.PanelListField}, panels.Where(Function(p) p.Visible))
+            Assert.True(kernel.UndoEntries.Count > undo)
+            Assert.Same(field.m_objectwrp, kernel.UndoEntries(undo))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ColsRefusesFewerThanThreeAndTakesForty()
+        Dim field As OBJFField = AddField(NewPage(True), "Input1", OBJFField.EFormType.TYPE_INPUTTEXT, Sub(f) f.m_multilines = True)
+        Using window As New Form()
+            Dim tab As TabFormField = ShowTab(window, field)
+            Assert.True(tab.TextBoxCols.Visible)
+            tab.TextBoxCols.Text = "2"
+            Answer(DialogResult.OK, Sub() tab.ValidateChildren())
+            Assert.Equal(-1, field.m_cols)
+            tab.TextBoxCols.Text = "40"
+            tab.ValidateChildren()
+            Assert.Equal(40, field.m_cols)
+            Assert.Equal(226, field.m_objectwrp.w)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpSwapsTheItemsWithTheirChecksAndDeleteRemovesOne()
+        Dim field As OBJFField = ListField(NewPage(True))
+        Using window As New Form()
+            Dim tab As TabFormField = ShowTab(window, field)
+            tab.CheckedListBoxListBox.SelectedIndex = 1
+            tab.ButListBoxUp.PerformClick()
+            Assert.Equal({"Blue|False", "Red|True", "Green|False"}, field.m_ListValue.Select(Function(i) i.m_value & "|" & i.m_selected))
+            Assert.Equal("1", field.m_ListValue(1).m_associatevalue)
+
+            tab.CheckedListBoxListBox.SelectedIndex = 0
+            tab.ButDelItemListbox.PerformClick()
+            Assert.Equal({"Red", "Green"}, field.m_ListValue.Select(Function(i) i.m_value))
+            Assert.Equal(0, tab.CheckedListBoxListBox.SelectedIndex)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheItemDialogAddsItsValueAndAssociatedValue()
+        Dim field As OBJFField = ListField(NewPage(True))
+        Using window As New Form()
+            Dim tab As TabFormField = ShowTab(window, field)
+            Answer(Sub() tab.ButAddItemListbox.PerformClick(),
+                   Sub(dialog)
+                       Dim itemdlg As FormItem = dialog
+                       itemdlg.TextValue.Text = "Yellow"
+                       itemdlg.TextAssValue.Text = "#ff0"
+                       itemdlg.ButOk.PerformClick()
+                   End Sub)
+            Assert.Equal("Yellow  [#ff0]", tab.CheckedListBoxListBox.Items(3))
+            Assert.Equal("Yellow|#ff0", field.m_ListValue(3).m_value & "|" & field.m_ListValue(3).m_associatevalue)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheItemsDropDownShowsTheItemsAndSplitsThemBack()
+        Using items As New UCItems(NewPage(True))
+            items.Init(Nothing, {Item("Red", "1", True), Item("Blue", "", False)})
+            Assert.Equal({"Red  [1]", "Blue"}, items.CheckedListBoxCombo.Items.Cast(Of String)())
+            Assert.Equal({0}, items.CheckedListBoxCombo.CheckedIndices.Cast(Of Integer)())
+            Dim value As String = Nothing, associate As String = Nothing
+            items.GetValueAndAssValueFormString("Red  [1]", value, associate)
+            Assert.Equal("Red", value)
+            Assert.Equal("1", associate)
+        End Using
+    End Sub
+End Class

@@ -79,7 +79,7 @@ Public Class HostForm
             number += 1
         End While
         Dim name As String = field.GetPresetName() & number
-        m_kernel.AddObject(field, name, 20, 20 + 30 * m_kernel.Objects.Count)
+        m_kernel.AddObject(field, name, 20, 20 + 45 * m_kernel.Objects.Count)
         If Not field.CanCreateObject() Then
             m_kernel.RemoveObject(name)
             Return Nothing

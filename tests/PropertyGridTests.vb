@@ -108,7 +108,7 @@ Public Class PropertyGridTests
             items.Show()
             items.CheckedListBoxCombo.SetItemChecked(items.CheckedListBoxCombo.Items.Add("Green  [g]"), True)
             If m_pressOK Then items.ButOk.PerformClick() Else items.ButCancel.PerformClick()
-            items.Hide()
+            items.Close()
             Return items.DialogResult
         End Function
 

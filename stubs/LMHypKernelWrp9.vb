@@ -12,8 +12,8 @@ Namespace LMHypKernelWrp9
         Public Objects As New List(Of CLMObject)
         ''' <summary>Each entry is the object given to PushUndoModifyObject, or "END" for a mark.</summary>
         Public UndoEntries As New List(Of Object)
-        Public ModifiedCount As Integer
 
+        Public Event Modified()
         Public Event SizeChanged(ByVal objectname As String)
         Public Event PropertyChanged(ByVal objectname As String)
 
@@ -64,7 +64,7 @@ Namespace LMHypKernelWrp9
         End Sub
 
         Public Sub ForceEventObjectModified()
-            ModifiedCount += 1
+            RaiseEvent Modified()
         End Sub
 
         Public Sub ReflectSizeChange(ByVal objectname As String)

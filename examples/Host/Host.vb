@@ -55,6 +55,7 @@ Public Class HostForm
         AddHandler m_grid.PropertyValueChanged, AddressOf Grid_PropertyValueChanged
         AddHandler m_kernel.SizeChanged, AddressOf Kernel_Changed
         AddHandler m_kernel.PropertyChanged, AddressOf Kernel_Changed
+        AddHandler m_kernel.Modified, Sub() m_page.Invalidate()
 
         If File.Exists(path) Then
             LoadPage()

@@ -568,6 +568,8 @@ Public Class CItemsEditor : Inherits UITypeEditor
                 End If
             Next i
             m_ff.m_ListValue = listvalue
+            ' The drawn size follows the new items, as after an item edit in the tab.
+            m_ff.RecalcFormField()
 
             ' Close the undo step first, then report the change and refresh the grid for this
             ' object.

@@ -237,7 +237,11 @@ Public Class TabFormField
                 TextBoxListSize.Text = m_formfield.m_size
 
                 ' The list and drop-down kinds both fill from the same m_ListValue, so switching
-                ' between them keeps the items and their selections.
+                ' between them keeps the items and their selections. On a kind change this runs
+                ' with m_blnInitDone True, which is turned off here so that ItemCheck does not
+                ' store the list while it is only partly filled.
+                blnWasInitDone = m_blnInitDone
+                m_blnInitDone = False
                 For index = 0 To m_formfield.m_ListValue.Length - 1
                     strValue = m_formfield.m_ListValue(index).m_value
                     If m_formfield.m_ListValue(index).m_associatevalue <> "" Then
@@ -251,6 +255,7 @@ Public Class TabFormField
                         CheckedListBoxListBox.SetItemCheckState(indi, CheckState.Checked)
                     End If
                 Next
+                m_blnInitDone = blnWasInitDone
 
             Case EFormType.TYPE_INPUTCOMBOBOX
 
@@ -260,6 +265,8 @@ Public Class TabFormField
 
                 PanelComboField.Enabled = True
 
+                blnWasInitDone = m_blnInitDone
+                m_blnInitDone = False
                 For index = 0 To m_formfield.m_ListValue.Length - 1
                     strValue = m_formfield.m_ListValue(index).m_value
                     If m_formfield.m_ListValue(index).m_associatevalue <> "" Then
@@ -270,6 +277,7 @@ Public Class TabFormField
                         CheckedListBoxCombo.SetItemCheckState(indi, CheckState.Checked)
                     End If
                 Next
+                m_blnInitDone = blnWasInitDone
 
 
             Case EFormType.TYPE_INPUTBUTTON
@@ -836,15 +844,17 @@ Catch_exception:
 
     ''' <summary>
     ''' Rebuilds the whole m_ListValue from the list box, which is the record of the items. Each
-    ''' entry is parsed back into value and associate.
+    ''' entry is parsed back into value and associate. During ItemCheck, changed holds the new
+    ''' check of an item whose state the list box still shows as the old one.
     ''' </summary>
-    Private Sub UpdateListBoxListValuesInElement()
+    Private Sub UpdateListBoxListValuesInElement(Optional ByVal changed As ItemCheckEventArgs = Nothing)
 
         Dim tmp() As CValue
         Dim index As Integer
         Dim strItem As Object
         Dim value As String
         Dim associate As String
+        Dim state As CheckState
 
         Call m_kernel.PushUndoModifyObject(m_objwrp, False)
 
@@ -859,8 +869,10 @@ Catch_exception:
             tmp(index) = New CValue
             tmp(index).m_value = value
             tmp(index).m_associatevalue = associate
+            state = CheckedListBoxListBox.GetItemCheckState(index)
+            If changed IsNot Nothing AndAlso changed.Index = index Then state = changed.NewValue
             ' Only Checked counts as selected, and Indeterminate is stored as not selected.
-            If CheckedListBoxListBox.GetItemCheckState(index) = CheckState.Checked Then
+            If state = CheckState.Checked Then
                 tmp(index).m_selected = True
             Else
                 tmp(index).m_selected = False
@@ -873,13 +885,14 @@ Catch_exception:
 
     End Sub
 
-    Private Sub UpdateListBoxComboValuesInElement()
+    Private Sub UpdateListBoxComboValuesInElement(Optional ByVal changed As ItemCheckEventArgs = Nothing)
 
         Dim tmp() As CValue
         Dim index As Integer
         Dim strItem As Object
         Dim value As String
         Dim associate As String
+        Dim state As CheckState
 
         Call m_kernel.PushUndoModifyObject(m_objwrp, False)
 
@@ -893,7 +906,9 @@ Catch_exception:
             tmp(index) = New CValue
             tmp(index).m_value = value
             tmp(index).m_associatevalue = associate
-            If CheckedListBoxCombo.GetItemCheckState(index) = CheckState.Checked Then
+            state = CheckedListBoxCombo.GetItemCheckState(index)
+            If changed IsNot Nothing AndAlso changed.Index = index Then state = changed.NewValue
+            If state = CheckState.Checked Then
                 tmp(index).m_selected = True
             Else
                 tmp(index).m_selected = False
@@ -1113,6 +1128,20 @@ Catch_exception:
 
     Private Sub CheckedListBoxCombo_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckedListBoxCombo.DoubleClick
         Call ValidCheckForComboBox()
+
+    End Sub
+
+    ' A check is stored as it changes: ItemCheck comes before the new state, and .NET raises no
+    ' SelectedValueChanged for a click on the item already selected.
+    Private Sub CheckedListBoxListBox_ItemCheck(ByVal sender As System.Object, ByVal e As ItemCheckEventArgs) Handles CheckedListBoxListBox.ItemCheck
+        If m_blnInitDone = False Then Return
+        Call UpdateListBoxListValuesInElement(e)
+
+    End Sub
+
+    Private Sub CheckedListBoxCombo_ItemCheck(ByVal sender As System.Object, ByVal e As ItemCheckEventArgs) Handles CheckedListBoxCombo.ItemCheck
+        If m_blnInitDone = False Then Return
+        Call UpdateListBoxComboValuesInElement(e)
 
     End Sub
 

@@ -86,6 +86,7 @@ Public Class PropertyGridTests
         Assert.Equal({"Red|1|True", "Blue||False", "Green|g|True"},
                      field.m_ListValue.Select(Function(i) i.m_value & "|" & i.m_associatevalue & "|" & i.m_selected))
         Assert.Same(field, kernel.UndoEntries(0))
+        Assert.Equal(51, field.m_objectwrp.w)
     End Sub
 
     ''' <summary>

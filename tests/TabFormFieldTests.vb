@@ -86,6 +86,24 @@ Public Class TabFormFieldTests
     End Sub
 
     <Fact>
+    Public Sub ACheckInTheItemsListIsStoredInTheField()
+        Dim field As OBJFField = ListField(NewPage(True))
+        field.m_allowmultiselect = True
+        Using window As New Form()
+            Dim tab As TabFormField = ShowTab(window, field)
+            tab.CheckedListBoxListBox.SetItemChecked(2, True)
+            Assert.Equal({True, False, True}, field.m_ListValue.Select(Function(i) i.m_selected))
+
+            tab.RadioCombo.Checked = True
+            Assert.Equal({True, False, True}, field.m_ListValue.Select(Function(i) i.m_selected))
+            tab.CheckedListBoxCombo.SetItemChecked(0, False)
+            tab.CheckedListBoxCombo.SetItemChecked(2, False)
+            tab.CheckedListBoxCombo.SetItemChecked(1, True)
+            Assert.Equal({False, True, False}, field.m_ListValue.Select(Function(i) i.m_selected))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheItemDialogAddsItsValueAndAssociatedValue()
         Dim field As OBJFField = ListField(NewPage(True))
         Using window As New Form()

@@ -55,7 +55,7 @@ Public Class HostForm
         AddHandler m_grid.PropertyValueChanged, AddressOf Grid_PropertyValueChanged
         AddHandler m_kernel.SizeChanged, AddressOf Kernel_Changed
         AddHandler m_kernel.PropertyChanged, AddressOf Kernel_Changed
-        AddHandler m_kernel.Modified, Sub() m_page.Invalidate()
+        AddHandler m_kernel.Modified, AddressOf Kernel_Modified
 
         If File.Exists(path) Then
             LoadPage()
@@ -198,12 +198,11 @@ Public Class HostForm
 
     Private Sub List_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         If m_list.SelectedItems.Count = 0 Then Exit Sub
-        For Each tabform As TabFormField In m_tabField.Controls.OfType(Of TabFormField)().ToList()
+        For Each tabform As TabFormField In m_tabField.Controls.OfType(Of TabFormField)()
             tabform.Finish()
-            tabform.Dispose()
         Next
         m_chosen = m_kernel.FindObject(m_list.SelectedItems(0).Text)
-        m_chosen.ManageObject.ShowTabElement(m_tabField)
+        ShowFieldTab()
         m_chosen.ManageObject.SetTabOptions(m_options)
         m_chosen.ManageObject.SetTabPosition(m_position)
         Dim properties As LMWebCreatorKernelRes9.ClassBasePropertiesObject = m_chosen.ManageObject.GetPropertyClass()
@@ -212,7 +211,25 @@ Public Class HostForm
         m_page.Invalidate()
     End Sub
 
+    ''' <summary>
+    ''' Shows the chosen object's Field tab anew. A change in the grid leaves the tab's controls out
+    ''' of date, and an edit in the tab would write them back over it.
+    ''' </summary>
+    Private Sub ShowFieldTab()
+        For Each tabform As TabFormField In m_tabField.Controls.OfType(Of TabFormField)().ToList()
+            tabform.Dispose()
+        Next
+        m_chosen.ManageObject.ShowTabElement(m_tabField)
+    End Sub
+
     Private Sub Grid_PropertyValueChanged(ByVal s As Object, ByVal e As PropertyValueChangedEventArgs)
         Kernel_Changed(m_chosen.objectname)
+        ShowFieldTab()
+    End Sub
+
+    ''' <summary>Only the grid's items drop-down reports Modified: its change is not a property value.</summary>
+    Private Sub Kernel_Modified()
+        m_page.Invalidate()
+        If m_chosen IsNot Nothing AndAlso IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ShowFieldTab))
     End Sub
 End Class

@@ -532,10 +532,10 @@ Public Class CItemsEditor : Inherits UITypeEditor
             IWindowsFormsEditorService)),  _
                   IWindowsFormsEditorService)
         ' Starts from the field's current items and multi-select setting, so the list shown
-        ' matches what is stored.
+        ' matches what is stored. The setting comes first, as Init's checks meet the one-check rule.
         Dim selectFonts As New UCItems(m_formPropClass.m_kernel)
-        selectFonts.Init(edSvc, m_ff.m_ListValue)
         selectFonts.m_allowmultiselect = m_ff.m_allowmultiselect
+        selectFonts.Init(edSvc, m_ff.m_ListValue)
 
         Dim uti As New LMWebCreatorKernelRes9.PositionDlgInPropertygrid
         uti.Position(m_formPropClass.m_propertygrid, selectFonts)
@@ -577,6 +577,7 @@ Public Class CItemsEditor : Inherits UITypeEditor
             m_formPropClass.m_kernel.ForceEventObjectModified()
             m_formPropClass.m_kernel.ReflectPropertyChange(m_ff.ObjectName)
         End If
+        selectFonts.Dispose()
 
         ' The new items are written straight to m_ff, so the original value is returned and the
         ' grid sees no value change; ReflectPropertyChange above refreshes the display.

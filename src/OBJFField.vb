@@ -369,6 +369,8 @@ Public Class OBJFField
                 m_objectwrp.w() = w
                 m_objectwrp.h() = h
         End Select
+        g.Dispose()
+        font.Dispose()
 
         ' Runs for every type, including TYPE_NULL, which keeps its old size.
         m_kernel.ReflectSizeChange(Me.ObjectName)
@@ -746,6 +748,7 @@ Public Class OBJFField
                     wrapstr = m_Value
                     ' The text area leaves room for the scroll-bar strip and a 5 px margin.
                     TextRenderer.DrawText(graf, wrapstr, usefont2, New Rectangle(xi + 1, yi + 1, wi - bmp_w - 1 - 5, hi - 1), Color.Black, flagdrawtext)
+                    usefont2.Dispose()
 
                     graf.DrawImage(m_bmpArrowUp, xi + wi - bmp_w - 1, yi + 1)
                     graf.DrawImage(m_bmpArrowDown, xi + wi - bmp_w - 1, yi + hi - bmp_h - 1)
@@ -786,6 +789,7 @@ Public Class OBJFField
                 Dim pen1 As New Pen(Color.FromArgb(255, 172, 158, 163))
                 graf.DrawLine(pen1, xi + 1, yi + hi - 1, xi + wi - 2, yi + hi - 1)
                 graf.DrawLine(pen1, xi + wi - 2, yi + hi - 1, xi + wi - 2, yi + 1)
+                pen1.Dispose()
                 graf.FillRectangle(New SolidBrush(Color.FromArgb(255, 236, 233, 216)), xi + 1, yi + 1, wi - 3, hi - 2)
                 If m_Value.Length > 0 Then
                     Dim measure As SizeF
@@ -795,6 +799,7 @@ Public Class OBJFField
                 End If
 
         End Select
+        curfont.Dispose()
     End Sub
 
     ''' <summary>
@@ -887,7 +892,7 @@ Public Class OBJFField
         End If
         cur_str += "rows=" + rows.ToString() + " "
         If wrapbuffer Is Nothing = False And wrapbuffer <> "" Then
-            cur_str += "wrap='obj" + id + "' wrapbuffer='" + System.Net.WebUtility.HtmlEncode(variable) + "' "
+            cur_str += "wrap='" + wrapbuffer + "' "
         End If
         If enable = False Then
             cur_str += "disabled=true "

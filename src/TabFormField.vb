@@ -51,10 +51,9 @@ Public Class TabFormField
 
     ''' <summary>
     ''' Turns a list item's display string back into its value and associate. Items are shown as the
-    ''' value, two spaces, then the associate in brackets, so posopen - 3 drops both spaces and the
-    ''' "[". For "red  [#f00]" the "[" is at 6, giving value Mid(str, 1, 3) = "red" and associate
-    ''' Mid(str, 7, 11 - 6 - 1) = "#f00". With no "[" the whole string is the value and the
-    ''' associate is "".
+    ''' value, two spaces, then the associate in brackets. For "red  [#f00]" the last "  [" is at 4,
+    ''' giving value Mid(str, 1, 3) = "red" and associate Mid(str, 7, 11 - 4 - 3) = "#f00". With no
+    ''' "  [", or no "]" at the end, the whole string is the value and the associate is "".
     ''' </summary>
     Private Sub GetValueAndAssValueFormString(ByVal str As String, _
                          ByRef value As String, _
@@ -65,13 +64,12 @@ Public Class TabFormField
 
         value = str
         associate = ""
-        ' InStr finds the first "[" and InStrRev the last "]", so an associate may itself hold
-        ' brackets, but any "[" inside the value ends the value at that point.
-        posopen = InStr(value, "[")
-        If posopen > 0 Then
-            posclose = InStrRev(value, "]")
-            value = Mid(str, 1, posopen - 3)
-            associate = Mid(str, posopen + 1, posclose - posopen - 1)
+        ' InStrRev finds the last "  [" and the last "]", so the value may itself hold brackets.
+        posopen = InStrRev(value, "  [")
+        posclose = InStrRev(value, "]")
+        If posopen > 0 And posclose = Len(value) Then
+            value = Mid(str, 1, posopen - 1)
+            associate = Mid(str, posopen + 3, posclose - posopen - 3)
         End If
 
     End Sub
@@ -245,9 +243,9 @@ Public Class TabFormField
                 For index = 0 To m_formfield.m_ListValue.Length - 1
                     strValue = m_formfield.m_ListValue(index).m_value
                     If m_formfield.m_ListValue(index).m_associatevalue <> "" Then
-                        ' The two spaces before "[" must stay in step with posopen - 3 in
-                        ' GetValueAndAssValueFormString, or reading the item back would cut or
-                        ' keep characters of the value.
+                        ' The two spaces before "[" must stay in step with the "  [" that
+                        ' GetValueAndAssValueFormString looks for, or reading the item back would
+                        ' not split it.
                         strValue = strValue & "  [" & m_formfield.m_ListValue(index).m_associatevalue & "]"
                     End If
                     indi = CheckedListBoxListBox.Items.Add(strValue)
@@ -522,13 +520,13 @@ Public Class TabFormField
             TextBoxMax.Visible = False
             TextBoxInputText.Visible = False
             TextBoxInputMultiLinesText.Visible = True
-            ComboTextWrap.Visible = False
+            ComboTextWrap.Visible = True
 
             LabelSize.Visible = False
             LabelMax.Visible = False
             LabelCols.Visible = True
             LabelRows.Visible = True
-            LabelWrap.Visible = False
+            LabelWrap.Visible = True
 
             Call m_kernel.PushUndoModifyObject(m_objwrp, False)
             m_formfield.m_password = False
@@ -937,6 +935,7 @@ Catch_exception:
             CheckedListBoxListBox.Items.Add(txtitem)
             Call UpdateListBoxListValuesInElement()
         End If
+        itemdlg.Dispose()
         itemdlg = Nothing
     End Sub
 
@@ -954,6 +953,7 @@ Catch_exception:
             CheckedListBoxCombo.Items.Add(txtitem)
             Call UpdateListBoxComboValuesInElement()
         End If
+        itemdlg.Dispose()
         itemdlg = Nothing
 
 
@@ -1027,6 +1027,7 @@ Catch_exception:
 
             Call UpdateListBoxListValuesInElement()
         End If
+        itemdlg.Dispose()
         itemdlg = Nothing
 
     End Sub
@@ -1055,6 +1056,7 @@ Catch_exception:
 
             Call UpdateListBoxComboValuesInElement()
         End If
+        itemdlg.Dispose()
         itemdlg = Nothing
 
 
@@ -1132,15 +1134,18 @@ Catch_exception:
     End Sub
 
     ' A check is stored as it changes: ItemCheck comes before the new state, and .NET raises no
-    ' SelectedValueChanged for a click on the item already selected.
+    ' SelectedValueChanged for a click on the item already selected. Where one check is allowed, a
+    ' new check first clears the others, so the item just checked is the one that stays.
     Private Sub CheckedListBoxListBox_ItemCheck(ByVal sender As System.Object, ByVal e As ItemCheckEventArgs) Handles CheckedListBoxListBox.ItemCheck
         If m_blnInitDone = False Then Return
+        If Not CheckBoxListMultipleSelection.Checked And e.NewValue = CheckState.Checked Then Call UnCheckAllForListBox()
         Call UpdateListBoxListValuesInElement(e)
 
     End Sub
 
     Private Sub CheckedListBoxCombo_ItemCheck(ByVal sender As System.Object, ByVal e As ItemCheckEventArgs) Handles CheckedListBoxCombo.ItemCheck
         If m_blnInitDone = False Then Return
+        If e.NewValue = CheckState.Checked Then Call UnCheckAllForCombo()
         Call UpdateListBoxComboValuesInElement(e)
 
     End Sub
@@ -1148,7 +1153,8 @@ Catch_exception:
 
     Private Sub CheckBoxListMultipleSelection_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxListMultipleSelection.CheckedChanged
         If m_blnInitDone = False Then Return
-        ' Turning multiple selection off clears every check in the list box.
+        ' Turning multiple selection off clears every check in the list box, and ItemCheck stores
+        ' each one in the field.
         If Not CheckBoxListMultipleSelection.Checked Then
             Call UnCheckAllForListBox()
 
@@ -1508,10 +1514,10 @@ Catch_exception:
     End Sub
 
     ''' <summary>
-    ''' This also handles TextBoxInputMultiLinesText.KeyUp, so a key there runs both KeyUp handlers.
-    ''' Enter runs both LostFocus handlers, and Escape writes each box's own text into m_Value.
+    ''' As in the multi-line box, Enter runs the LostFocus handler and Escape writes the box's own
+    ''' text into m_Value.
     ''' </summary>
-    Private Sub TextBoxInputCheck_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBoxInputCheck.KeyUp, TextBoxInputMultiLinesText.KeyUp
+    Private Sub TextBoxInputCheck_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBoxInputCheck.KeyUp
         If e.KeyCode = Keys.Enter Then
             TextBoxInputCheck_LostFocus(Nothing, Nothing)
         End If

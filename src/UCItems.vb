@@ -21,23 +21,23 @@ Public Class UCItems
     End Sub
 
     ''' <summary>
-    ''' Splits an entry of the form "value  [associate]". For "Red  [1]", "[" is at 6 and "]" at 8,
-    ''' so value is "Red" and associate is "1". Without "[" the whole string is the value and
-    ''' associate is empty.
+    ''' Splits an entry of the form "value  [associate]". For "Red  [1]", "  [" is at 4 and "]" at 8,
+    ''' so value is "Red" and associate is "1". Without "  [" or a closing "]" at the end the whole
+    ''' string is the value and associate is empty.
     ''' </summary>
     Public Sub GetValueAndAssValueFormString(ByVal str As String, ByRef value As String, ByRef associate As String)
         Dim pos1 As Integer
         Dim pos2 As Integer
         value = str
         associate = ""
-        ' The first "[" and the last "]" bound the associate value.
-        pos1 = InStr(value, "[")
-        If pos1 > 0 Then
-            pos2 = InStrRev(value, "]")
-            ' Subtracting 3 drops the two spaces and the bracket, so this relies on the exact "
-            ' [" separator written by Init, add and modify.
-            value = Mid(str, 1, pos1 - 3)
-            associate = Mid(str, pos1 + 1, pos2 - pos1 - 1)
+        ' The last "  [" and the "]" that ends the entry bound the associate value, so the value
+        ' itself may hold brackets.
+        pos1 = InStrRev(value, "  [")
+        pos2 = InStrRev(value, "]")
+        If pos1 > 0 And pos2 = Len(value) Then
+            ' The exact "  [" separator is written by Init, add and modify.
+            value = Mid(str, 1, pos1 - 1)
+            associate = Mid(str, pos1 + 3, pos2 - pos1 - 3)
         End If
     End Sub
     Private Sub ButOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButOk.Click
@@ -89,6 +89,7 @@ Public Class UCItems
             ' New entries are appended unchecked.
             CheckedListBoxCombo.Items.Add(value)
         End If
+        Form.Dispose()
         Form = Nothing
 
     End Sub
@@ -129,6 +130,7 @@ Public Class UCItems
             If Form.TextAssValue.Text <> "" Then value = value & "  [" & Form.TextAssValue.Text & "]"
             CheckedListBoxCombo.Items.Item(CheckedListBoxCombo.SelectedIndex) = value
         End If
+        Form.Dispose()
         Form = Nothing
 
     End Sub
@@ -163,6 +165,12 @@ Public Class UCItems
 
     Private Sub CheckedListBoxCombo_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckedListBoxCombo.DoubleClick
         ValidCheckForComboBox()
+    End Sub
+
+    ' In single-check mode a new check first clears the others, so the item just checked is the
+    ' one that stays. ItemCheck comes before the new state, so that item is still unchecked here.
+    Private Sub CheckedListBoxCombo_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles CheckedListBoxCombo.ItemCheck
+        If Not m_allowmultiselect And e.NewValue = Windows.Forms.CheckState.Checked Then UnCheckAllForCombo()
     End Sub
 
 

@@ -85,6 +85,13 @@ Public Class OBJFFieldTests
 
         Dim script As String = Export(Sub(fio) form.ExportToDHTML(fio, "", ""))
         Assert.Equal("LMObjects[objindex++] = LMInputField(""Input1"",""Form1"",100,50,143," & text.m_objectwrp.h & ",true,0,true,false,false,true);" & Environment.NewLine, script)
+
+        Dim area As OBJFField = AddField(kernel, "Area1", OBJFField.EFormType.TYPE_INPUTTEXT,
+            Sub(f)
+                f.m_multilines = True
+                f.m_wraptype = OBJFField.EWrapType.TYPE_PHYSICAL
+            End Sub)
+        Assert.Contains("<textarea id='objArea1' name='vArea1' rows=3 wrap='PHYSICAL' onclick=", Export(Sub(fio) area.FormFieldExportHTMLLayout(fio, "Form1")))
     End Sub
 
     <Fact>

@@ -83,7 +83,7 @@ Public Class PropertyGridTests
         Assert.Empty(kernel.UndoEntries)
 
         Call New CItemsEditor().EditValue(New EditorContext(props, True), New EditorContext(props, True), "Red, Blue")
-        Assert.Equal({"Red|1|True", "Blue||False", "Green|g|True"},
+        Assert.Equal({"Red|1|False", "Blue||False", "Green|g|True"},
                      field.m_ListValue.Select(Function(i) i.m_value & "|" & i.m_associatevalue & "|" & i.m_selected))
         Assert.Same(field, kernel.UndoEntries(0))
         Assert.Equal(51, field.m_objectwrp.w)

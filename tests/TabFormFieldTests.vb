@@ -53,7 +53,7 @@ Public Class TabFormFieldTests
     End Sub
 
     <Fact>
-    Public Sub ColsRefusesFewerThanThreeAndTakesForty()
+    Public Sub ColsRefusesFewerThanThreeAndTakesFortyAndEscapeKeepsTheMultiLineValue()
         Dim field As OBJFField = AddField(NewPage(True), "Input1", OBJFField.EFormType.TYPE_INPUTTEXT, Sub(f) f.m_multilines = True)
         Using window As New Form()
             Dim tab As TabFormField = ShowTab(window, field)
@@ -65,6 +65,11 @@ Public Class TabFormFieldTests
             tab.ValidateChildren()
             Assert.Equal(40, field.m_cols)
             Assert.Equal(226, field.m_objectwrp.w)
+
+            tab.TextBoxInputMultiLinesText.Text = "two" & vbCrLf & "lines"
+            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(
+                tab.TextBoxInputMultiLinesText, {New KeyEventArgs(Keys.Escape)})
+            Assert.Equal("two" & vbCrLf & "lines", field.m_Value)
         End Using
     End Sub
 
@@ -100,6 +105,14 @@ Public Class TabFormFieldTests
             tab.CheckedListBoxCombo.SetItemChecked(2, False)
             tab.CheckedListBoxCombo.SetItemChecked(1, True)
             Assert.Equal({False, True, False}, field.m_ListValue.Select(Function(i) i.m_selected))
+
+            tab.RadioList.Checked = True
+            tab.CheckBoxListMultipleSelection.Checked = False
+            Assert.Equal({False, False, False}, field.m_ListValue.Select(Function(i) i.m_selected))
+            tab.CheckedListBoxListBox.SetItemChecked(0, True)
+            tab.CheckedListBoxListBox.SetItemChecked(2, True)
+            tab.CheckedListBoxListBox.SelectedIndex = 1
+            Assert.Equal({False, False, True}, field.m_ListValue.Select(Function(i) i.m_selected))
         End Using
     End Sub
 
@@ -111,12 +124,12 @@ Public Class TabFormFieldTests
             Answer(Sub() tab.ButAddItemListbox.PerformClick(),
                    Sub(dialog)
                        Dim itemdlg As FormItem = dialog
-                       itemdlg.TextValue.Text = "Yellow"
+                       itemdlg.TextValue.Text = "Yellow[1]"
                        itemdlg.TextAssValue.Text = "#ff0"
                        itemdlg.ButOk.PerformClick()
                    End Sub)
-            Assert.Equal("Yellow  [#ff0]", tab.CheckedListBoxListBox.Items(3))
-            Assert.Equal("Yellow|#ff0", field.m_ListValue(3).m_value & "|" & field.m_ListValue(3).m_associatevalue)
+            Assert.Equal("Yellow[1]  [#ff0]", tab.CheckedListBoxListBox.Items(3))
+            Assert.Equal("Yellow[1]|#ff0", field.m_ListValue(3).m_value & "|" & field.m_ListValue(3).m_associatevalue)
         End Using
     End Sub
 
@@ -130,6 +143,14 @@ Public Class TabFormFieldTests
             items.GetValueAndAssValueFormString("Red  [1]", value, associate)
             Assert.Equal("Red", value)
             Assert.Equal("1", associate)
+            items.GetValueAndAssValueFormString("a[b  [1]", value, associate)
+            Assert.Equal("a[b|1", value & "|" & associate)
+            items.GetValueAndAssValueFormString("a[b", value, associate)
+            Assert.Equal("a[b|", value & "|" & associate)
+
+            items.CheckedListBoxCombo.SetItemChecked(1, True)
+            items.CheckedListBoxCombo.SelectedIndex = 0
+            Assert.Equal({1}, items.CheckedListBoxCombo.CheckedIndices.Cast(Of Integer)())
         End Using
     End Sub
 End Class

@@ -424,18 +424,18 @@ Public Class OwnerFormChoice : Inherits StringConverter
     ByVal context As ITypeDescriptorContext) As _
     StandardValuesCollection
         Dim str() As String
-        Dim m_ff As FormFieldPropertyClass
+        Dim propclass As FormFieldPropertyClass
 
         ' With several objects selected the grid passes an array, and only the first element
         ' supplies the form list. An empty array would fail on GetValue(0).
         If TypeOf context.Instance Is System.Array Then
             With CType(context.Instance, System.Array)
-                m_ff = CType(.GetValue(0), FormFieldPropertyClass)
+                propclass = CType(.GetValue(0), FormFieldPropertyClass)
             End With
         Else
-            m_ff = CType(context.Instance, FormFieldPropertyClass)
+            propclass = CType(context.Instance, FormFieldPropertyClass)
         End If
-        m_ff.m_ff.LoadListFormName(str)
+        propclass.m_ff.LoadListFormName(str)
         Return New StandardValuesCollection(str)
     End Function
 End Class
@@ -459,16 +459,16 @@ Public Class VariableChoice : Inherits StringConverter
     Public Overrides Function GetStandardValues( _
     ByVal context As ITypeDescriptorContext) As _
     StandardValuesCollection
-        Dim m_ff As FormFieldPropertyClass
+        Dim propclass As FormFieldPropertyClass
         If TypeOf context.Instance Is System.Array Then
             With CType(context.Instance, System.Array)
-                m_ff = CType(.GetValue(0), FormFieldPropertyClass)
+                propclass = CType(.GetValue(0), FormFieldPropertyClass)
             End With
         Else
-            m_ff = CType(context.Instance, FormFieldPropertyClass)
+            propclass = CType(context.Instance, FormFieldPropertyClass)
         End If
         Dim strarray() As String
-        m_ff.m_ff.LoadListVariable(strarray)
+        propclass.m_ff.LoadListVariable(strarray)
         Return New StandardValuesCollection(strarray)
     End Function
 End Class
@@ -517,69 +517,69 @@ Public Class CItemsEditor : Inherits UITypeEditor
     ByVal value As Object) _
     As Object
         Dim i As Integer
-        Dim Objvararray As String
-        Dim objectordre As Object
+        Dim assvalue As String
+        Dim item As Object
         Dim valuevar As String
-        Dim m_ff As OBJFField
+        Dim field As OBJFField
         Dim listvalue() As OBJFField.CValue
 
-        Dim m_formPropClass As FormFieldPropertyClass
+        Dim propclass As FormFieldPropertyClass
 
-        m_formPropClass = CType(context.Instance, FormFieldPropertyClass)
-        m_ff = m_formPropClass.m_ff
+        propclass = CType(context.Instance, FormFieldPropertyClass)
+        field = propclass.m_ff
         Dim edSvc As IWindowsFormsEditorService = _
             CType(provider.GetService(GetType( _
             IWindowsFormsEditorService)),  _
                   IWindowsFormsEditorService)
         ' Starts from the field's current items and multi-select setting, so the list shown
         ' matches what is stored. The setting comes first, as Init's checks meet the one-check rule.
-        Dim selectFonts As New UCItems(m_formPropClass.m_kernel)
-        selectFonts.m_allowmultiselect = m_ff.m_allowmultiselect
-        selectFonts.Init(edSvc, m_ff.m_ListValue)
+        Dim selectItems As New UCItems(propclass.m_kernel)
+        selectItems.m_allowmultiselect = field.m_allowmultiselect
+        selectItems.Init(edSvc, field.m_ListValue)
 
         Dim uti As New LMWebCreatorKernelRes9.PositionDlgInPropertygrid
-        uti.Position(m_formPropClass.m_propertygrid, selectFonts)
+        uti.Position(propclass.m_propertygrid, selectItems)
 
-        edSvc.ShowDialog(selectFonts)
-        If selectFonts.DialogResult = System.Windows.Forms.DialogResult.OK Then
+        edSvc.ShowDialog(selectItems)
+        If selectItems.DialogResult = System.Windows.Forms.DialogResult.OK Then
             ' The undo step opens only after OK and before m_ListValue is replaced, so it records
             ' the old items; UndoPropertyMarkEnd below closes it. On cancel neither the list nor
             ' the undo stack changes.
-            m_formPropClass.m_kernel.PushUndoModifyObject(m_ff, True)
+            propclass.m_kernel.PushUndoModifyObject(field, True)
 
             ' One entry per row of the drop-down: 3 rows give indices 0 to 2, and 0 rows give an
             ' empty array, which clears the items.
-            ReDim listvalue(selectFonts.CheckedListBoxCombo.Items.Count - 1)
+            ReDim listvalue(selectItems.CheckedListBoxCombo.Items.Count - 1)
 
-            For i = 0 To selectFonts.CheckedListBoxCombo.Items.Count - 1 Step 1
+            For i = 0 To selectItems.CheckedListBoxCombo.Items.Count - 1 Step 1
                 ' Each row's text is split into its value and associated value, and the row's
                 ' position keeps the item order.
-                objectordre = selectFonts.CheckedListBoxCombo.Items(i)
-                selectFonts.GetValueAndAssValueFormString(CStr(objectordre), valuevar, Objvararray)
+                item = selectItems.CheckedListBoxCombo.Items(i)
+                selectItems.GetValueAndAssValueFromString(CStr(item), valuevar, assvalue)
                 listvalue(i) = New OBJFField.CValue()
                 listvalue(i).m_value = valuevar
-                listvalue(i).m_associatevalue = Objvararray
+                listvalue(i).m_associatevalue = assvalue
                 ' Only a fully checked row counts as selected; an indeterminate row is stored as
                 ' not selected.
-                If selectFonts.CheckedListBoxCombo.GetItemCheckState(i) = CheckState.Checked Then
+                If selectItems.CheckedListBoxCombo.GetItemCheckState(i) = CheckState.Checked Then
                     listvalue(i).m_selected = True
                 Else
                     listvalue(i).m_selected = False
                 End If
             Next i
-            m_ff.m_ListValue = listvalue
+            field.m_ListValue = listvalue
             ' The drawn size follows the new items, as after an item edit in the tab.
-            m_ff.RecalcFormField()
+            field.RecalcFormField()
 
             ' Close the undo step first, then report the change and refresh the grid for this
             ' object.
-            m_formPropClass.m_kernel.UndoPropertyMarkEnd(True)
-            m_formPropClass.m_kernel.ForceEventObjectModified()
-            m_formPropClass.m_kernel.ReflectPropertyChange(m_ff.ObjectName)
+            propclass.m_kernel.UndoPropertyMarkEnd(True)
+            propclass.m_kernel.ForceEventObjectModified()
+            propclass.m_kernel.ReflectPropertyChange(field.ObjectName)
         End If
-        selectFonts.Dispose()
+        selectItems.Dispose()
 
-        ' The new items are written straight to m_ff, so the original value is returned and the
+        ' The new items are written straight to the field, so the original value is returned and the
         ' grid sees no value change; ReflectPropertyChange above refreshes the display.
         Return value
     End Function

@@ -55,7 +55,7 @@ Public Class TabFormField
     ''' giving value Mid(str, 1, 3) = "red" and associate Mid(str, 7, 11 - 4 - 3) = "#f00". With no
     ''' "  [", or no "]" at the end, the whole string is the value and the associate is "".
     ''' </summary>
-    Private Sub GetValueAndAssValueFormString(ByVal str As String, _
+    Private Sub GetValueAndAssValueFromString(ByVal str As String, _
                          ByRef value As String, _
                          ByRef associate As String)
 
@@ -106,7 +106,7 @@ Public Class TabFormField
     Private Sub FillFormFieldTab()
         Dim indi As Integer
         Dim index As Integer
-        Dim aType() As String
+        Dim aVariable() As String
         Dim aOwner() As String
         Dim strValue As String
         Dim blnWasInitDone As Boolean
@@ -124,9 +124,9 @@ Public Class TabFormField
         CheckedListBoxCombo.BeginUpdate()
 
         'Remplir les Variable possible
-        Call m_formfield.LoadListVariable(aType)
-        For indi = 0 To UBound(aType)
-            ComboBoxVariable.Items.Add(aType(indi))
+        Call m_formfield.LoadListVariable(aVariable)
+        For indi = 0 To UBound(aVariable)
+            ComboBoxVariable.Items.Add(aVariable(indi))
         Next indi
         ' A field with no variable name gets "v" plus its object name, so "Field1" becomes
         ' "vField1". This is written to the model directly, with no undo entry.
@@ -244,7 +244,7 @@ Public Class TabFormField
                     strValue = m_formfield.m_ListValue(index).m_value
                     If m_formfield.m_ListValue(index).m_associatevalue <> "" Then
                         ' The two spaces before "[" must stay in step with the "  [" that
-                        ' GetValueAndAssValueFormString looks for, or reading the item back would
+                        ' GetValueAndAssValueFromString looks for, or reading the item back would
                         ' not split it.
                         strValue = strValue & "  [" & m_formfield.m_ListValue(index).m_associatevalue & "]"
                     End If
@@ -332,7 +332,7 @@ Public Class TabFormField
     End Sub
 
 
-    Private Sub UnCeckAllFieldsPanel()
+    Private Sub UnCheckAllFieldsPanel()
         RadioText.Checked = False
         RadioRadio.Checked = False
         RadioCheck.Checked = False
@@ -863,7 +863,7 @@ Catch_exception:
 
         For index = 0 To CheckedListBoxListBox.Items.Count - 1
             strItem = CheckedListBoxListBox.Items(index)
-            Call GetValueAndAssValueFormString(strItem, value, associate)
+            Call GetValueAndAssValueFromString(strItem, value, associate)
             tmp(index) = New CValue
             tmp(index).m_value = value
             tmp(index).m_associatevalue = associate
@@ -900,7 +900,7 @@ Catch_exception:
         For index = 0 To CheckedListBoxCombo.Items.Count - 1
 
             strItem = CheckedListBoxCombo.Items(index)
-            Call GetValueAndAssValueFormString(strItem, value, associate)
+            Call GetValueAndAssValueFromString(strItem, value, associate)
             tmp(index) = New CValue
             tmp(index).m_value = value
             tmp(index).m_associatevalue = associate
@@ -1007,7 +1007,7 @@ Catch_exception:
         Dim value As String
         Dim Associate As String
         ' The dialog starts with the selected item split back into value and associate.
-        Call GetValueAndAssValueFormString(CheckedListBoxListBox.Items.Item(CheckedListBoxListBox.SelectedIndex), value, Associate)
+        Call GetValueAndAssValueFromString(CheckedListBoxListBox.Items.Item(CheckedListBoxListBox.SelectedIndex), value, Associate)
         Dim itemdlg As FormItem
         Dim frm As System.Windows.Forms.Form
 
@@ -1036,7 +1036,7 @@ Catch_exception:
         If CheckedListBoxCombo.SelectedIndex = -1 Then Exit Sub
         Dim value As String
         Dim Associate As String
-        Call GetValueAndAssValueFormString(CheckedListBoxCombo.Items.Item(CheckedListBoxCombo.SelectedIndex), value, Associate)
+        Call GetValueAndAssValueFromString(CheckedListBoxCombo.Items.Item(CheckedListBoxCombo.SelectedIndex), value, Associate)
         Dim itemdlg As FormItem
         Dim frm As System.Windows.Forms.Form
 

@@ -25,7 +25,7 @@ Public Class UCItems
     ''' so value is "Red" and associate is "1". Without "  [" or a closing "]" at the end the whole
     ''' string is the value and associate is empty.
     ''' </summary>
-    Public Sub GetValueAndAssValueFormString(ByVal str As String, ByRef value As String, ByRef associate As String)
+    Public Sub GetValueAndAssValueFromString(ByVal str As String, ByRef value As String, ByRef associate As String)
         Dim pos1 As Integer
         Dim pos2 As Integer
         value = str
@@ -120,7 +120,7 @@ Public Class UCItems
         str = CheckedListBoxCombo.Items.Item(CheckedListBoxCombo.SelectedIndex)
         ' Splits the display text back into its two fields so the dialog opens with them filled
         ' in.
-        GetValueAndAssValueFormString(str, text, assvalue)
+        GetValueAndAssValueFromString(str, text, assvalue)
         Form = New FormItem(m_kernel)
         Form.TextValue.Text = text
         Form.TextAssValue.Text = assvalue

@@ -140,12 +140,12 @@ Public Class TabFormFieldTests
             Assert.Equal({"Red  [1]", "Blue"}, items.CheckedListBoxCombo.Items.Cast(Of String)())
             Assert.Equal({0}, items.CheckedListBoxCombo.CheckedIndices.Cast(Of Integer)())
             Dim value As String = Nothing, associate As String = Nothing
-            items.GetValueAndAssValueFormString("Red  [1]", value, associate)
+            items.GetValueAndAssValueFromString("Red  [1]", value, associate)
             Assert.Equal("Red", value)
             Assert.Equal("1", associate)
-            items.GetValueAndAssValueFormString("a[b  [1]", value, associate)
+            items.GetValueAndAssValueFromString("a[b  [1]", value, associate)
             Assert.Equal("a[b|1", value & "|" & associate)
-            items.GetValueAndAssValueFormString("a[b", value, associate)
+            items.GetValueAndAssValueFromString("a[b", value, associate)
             Assert.Equal("a[b|", value & "|" & associate)
 
             items.CheckedListBoxCombo.SetItemChecked(1, True)

@@ -398,7 +398,7 @@ Public Class OBJFField
 
         ' Index 0 of the kernel's object list is skipped.
         For i As Integer = 1 To listobj.Count - 1
-            objmanage = m_kernelmanage.GetManageObjectFromName(CType(m_kernel, Object), listobj(i))
+            objmanage = m_kernelmanage.GetManageObjectFromName(m_kernel, listobj(i))
             If objmanage Is Nothing Then
                 Continue For
             End If
@@ -434,7 +434,7 @@ Public Class OBJFField
         Dim curvarcount As Integer
 
         For i As Integer = 1 To listobj.Count - 1
-            objmanage = m_kernelmanage.GetManageObjectFromName(CType(m_kernel, Object), listobj(i))
+            objmanage = m_kernelmanage.GetManageObjectFromName(m_kernel, listobj(i))
             If objmanage Is Nothing Then
                 Continue For
             End If
@@ -479,8 +479,7 @@ Public Class OBJFField
 
         End While
 
-        Dim ret_str As String = accustr
-        Return ret_str
+        Return accustr
     End Function
 
     ''' <summary>
@@ -567,7 +566,7 @@ Public Class OBJFField
         m_required = values(0)
         m_mustdigit = values(1)
         m_mustalpha = values(2)
-        m_mustmail = CInt(values(3))
+        m_mustmail = values(3)
 
         m_Value = LoadValue(fio)
         ' For list types the value block only carries the items. It is parsed into m_ListValue,
@@ -584,8 +583,7 @@ Public Class OBJFField
     End Function
 
     Public Overrides Function SetPageMarkerTag() As String
-        Dim str As String = "FORMFIELD {"
-        Return str
+        Return "FORMFIELD {"
     End Function
 
     ''' <summary>
@@ -730,7 +728,6 @@ Public Class OBJFField
                 Dim bmp_w, bmp_h As Integer
                 Dim usefont2 As Font
                 Dim flagdrawtext As TextFormatFlags
-                Dim wrapstr As String
 
                 graf.FillRectangle(New SolidBrush(Color.White), xi, yi, wi, hi)
                 graf.DrawRectangle(New Pen(Color.Black), xi, yi, wi - 1, hi - 1)
@@ -745,9 +742,8 @@ Public Class OBJFField
                     flagdrawtext = TextFormatFlags.ExternalLeading Or TextFormatFlags.NoPrefix Or _
                                     TextFormatFlags.WordBreak Or TextFormatFlags.PreserveGraphicsClipping
 
-                    wrapstr = m_Value
                     ' The text area leaves room for the scroll-bar strip and a 5 px margin.
-                    TextRenderer.DrawText(graf, wrapstr, usefont2, New Rectangle(xi + 1, yi + 1, wi - bmp_w - 1 - 5, hi - 1), Color.Black, flagdrawtext)
+                    TextRenderer.DrawText(graf, m_Value, usefont2, New Rectangle(xi + 1, yi + 1, wi - bmp_w - 1 - 5, hi - 1), Color.Black, flagdrawtext)
                     usefont2.Dispose()
 
                     graf.DrawImage(m_bmpArrowUp, xi + wi - bmp_w - 1, yi + 1)
@@ -1251,10 +1247,7 @@ Public Class OBJFField
     End Sub
 
     Public Overrides Function GetPresetName() As String
-        Dim presetname As String
-
-        presetname = m_ResMan.GetString("RES_ABRVNAMEINPUT")
-        Return presetname
+        Return m_ResMan.GetString("RES_ABRVNAMEINPUT")
     End Function
 
     Public Overrides Function GetPropertyClass() As Object
@@ -1350,7 +1343,6 @@ Public Class OBJFField
         bTop = False
         bRight = False
         bBottom = False
-        Exit Sub
     End Sub
 
     Public Overrides Sub SetTabPosition(ByVal tab As System.Object)

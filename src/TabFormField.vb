@@ -1170,7 +1170,7 @@ Catch_exception:
         If CheckedListBoxListBox.SelectedIndex = -1 Then Exit Sub
 
         Dim count As Integer
-        Dim i As Object
+        Dim i As Integer
         Dim itemsource As Object
         Dim itemselectstate As CheckState
 
@@ -1203,7 +1203,7 @@ Catch_exception:
         If CheckedListBoxListBox.SelectedIndex = -1 Then Exit Sub
 
         Dim count As Integer
-        Dim i As Object
+        Dim i As Integer
         Dim itemsource As Object
         Dim itemselectstate As CheckState
 
@@ -1232,7 +1232,7 @@ Catch_exception:
         If CheckedListBoxCombo.SelectedIndex = -1 Then Exit Sub
 
         Dim count As Integer
-        Dim i As Object
+        Dim i As Integer
         Dim itemsource As Object
         Dim itemselectstate As CheckState
 
@@ -1263,7 +1263,7 @@ Catch_exception:
         If CheckedListBoxCombo.SelectedIndex = -1 Then Exit Sub
 
         Dim count As Integer
-        Dim i As Object
+        Dim i As Integer
         Dim itemsource As Object
         Dim itemselectstate As CheckState
 

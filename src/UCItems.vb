@@ -1,4 +1,3 @@
-Imports OBJFField.CValue
 Imports System.Windows.Forms.Design
 
 Public Class UCItems
@@ -56,12 +55,11 @@ Public Class UCItems
     ''' Sets m_service, which both buttons use to close the drop-down, so this must run before the
     ''' form is shown.
     ''' </summary>
-    Public Function Init(ByVal service As System.Windows.Forms.Design.IWindowsFormsEditorService, ByVal listvalue() As OBJFField.CValue)
+    Public Sub Init(ByVal service As System.Windows.Forms.Design.IWindowsFormsEditorService, ByVal listvalue() As OBJFField.CValue)
 
         Dim i As Integer
-        Dim lit As New System.Windows.Forms.ListBox
         Dim value As String
-        Dim indul As Integer
+        Dim index As Integer
 
         m_service = service
 
@@ -70,12 +68,12 @@ Public Class UCItems
             ' The associate value is shown in brackets after two spaces, which is the format the
             ' parser above expects.
             If listvalue(i).m_associatevalue <> "" Then value = value & "  [" & listvalue(i).m_associatevalue & "]"
-            indul = CheckedListBoxCombo.Items.Add(value)
+            index = CheckedListBoxCombo.Items.Add(value)
             If listvalue(i).m_selected Then
-                CheckedListBoxCombo.SetItemCheckState(indul, Windows.Forms.CheckState.Checked)
+                CheckedListBoxCombo.SetItemCheckState(index, Windows.Forms.CheckState.Checked)
             End If
         Next i
-    End Function
+    End Sub
 
     Private Sub ButAddItemCombo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButAddItemCombobox.Click
         Dim Form As New FormItem(m_kernel)
@@ -135,7 +133,7 @@ Public Class UCItems
 
     End Sub
     Private Sub UnCheckAllForCombo()
-        Dim i As Object
+        Dim i As Integer
         'Décocher tout les éléments
         For i = 0 To CheckedListBoxCombo.Items.Count - 1
             If CheckedListBoxCombo.GetItemCheckState(i) = Windows.Forms.CheckState.Checked Then
@@ -176,23 +174,23 @@ Public Class UCItems
 
     Private Sub ButComboBoxUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButComboBoxUp.Click
         Dim count As Integer
-        Dim key As Object
+        Dim index As Integer
         Dim str As Object
         Dim check As System.Windows.Forms.CheckState
 
         If CheckedListBoxCombo.SelectedIndex = -1 Then Exit Sub
         count = CheckedListBoxCombo.Items.Count
         ' Starts at 1 because the first item cannot move up.
-        For key = 1 To count - 1
-            If CheckedListBoxCombo.GetSelected(key) Then
-                str = CheckedListBoxCombo.Items.Item(key)
+        For index = 1 To count - 1
+            If CheckedListBoxCombo.GetSelected(index) Then
+                str = CheckedListBoxCombo.Items.Item(index)
                 ' The check state is read before removal and reapplied after insertion, so it
                 ' follows the moved text.
-                check = CheckedListBoxCombo.GetItemCheckState(key)
-                CheckedListBoxCombo.Items.RemoveAt(key)
-                CheckedListBoxCombo.Items.Insert(key - 1, str)
-                CheckedListBoxCombo.SetSelected(key - 1, True)
-                CheckedListBoxCombo.SetItemCheckState(key - 1, check)
+                check = CheckedListBoxCombo.GetItemCheckState(index)
+                CheckedListBoxCombo.Items.RemoveAt(index)
+                CheckedListBoxCombo.Items.Insert(index - 1, str)
+                CheckedListBoxCombo.SetSelected(index - 1, True)
+                CheckedListBoxCombo.SetItemCheckState(index - 1, check)
                 Exit Sub
             End If
         Next
@@ -200,20 +198,20 @@ Public Class UCItems
 
     Private Sub ButComboBoxDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButComboBoxDown.Click
         Dim count As Integer
-        Dim key As Object
+        Dim index As Integer
         Dim str As Object
         Dim check As System.Windows.Forms.CheckState
         If CheckedListBoxCombo.SelectedIndex = -1 Then Exit Sub
         count = CheckedListBoxCombo.Items.Count
         ' Starts at count - 2 because the last item cannot move down.
-        For key = count - 2 To 0 Step -1
-            If CheckedListBoxCombo.GetSelected(key) Then
-                str = CheckedListBoxCombo.Items.Item(key)
-                check = CheckedListBoxCombo.GetItemCheckState(key)
-                CheckedListBoxCombo.Items.RemoveAt(key)
-                CheckedListBoxCombo.Items.Insert(key + 1, str)
-                CheckedListBoxCombo.SetSelected(key + 1, True)
-                CheckedListBoxCombo.SetItemCheckState(key + 1, check)
+        For index = count - 2 To 0 Step -1
+            If CheckedListBoxCombo.GetSelected(index) Then
+                str = CheckedListBoxCombo.Items.Item(index)
+                check = CheckedListBoxCombo.GetItemCheckState(index)
+                CheckedListBoxCombo.Items.RemoveAt(index)
+                CheckedListBoxCombo.Items.Insert(index + 1, str)
+                CheckedListBoxCombo.SetSelected(index + 1, True)
+                CheckedListBoxCombo.SetItemCheckState(index + 1, check)
                 Exit Sub
             End If
         Next

@@ -927,9 +927,9 @@ Public Class OBJFField
         If enable = False Then
             cur_str += "disabled=true "
         End If
-        If m_buttonaction = 1 Then
+        If m_buttonaction = FormFieldPropertyClass.EButtonAction.TYPE_SUBMIT Then
             cur_str += "onclick=ButonOnClickSubmit('" + id + "','" + form + "'); "
-        ElseIf m_buttonaction = 2 Then
+        ElseIf m_buttonaction = FormFieldPropertyClass.EButtonAction.TYPE_RESET Then
             cur_str += "onclick=ButonOnClickReset('" + id + "','" + form + "'); "
         End If
         cur_str += "ondblclick=FireEvent('" + id + "','_OnDblClick'); "

@@ -288,7 +288,7 @@ Public Class TabFormField
 
                 TextBoxInputButton.Text = m_formfield.m_Value
                 'quel bouton est choisi
-                If m_formfield.m_buttonaction = 1 Then
+                If m_formfield.m_buttonaction = FormFieldPropertyClass.EButtonAction.TYPE_SUBMIT Then
                     RadioBoxSubmit.Checked = True
                 Else
                     RadioBoxReset.Checked = True
@@ -1411,8 +1411,7 @@ Catch_exception:
         If m_blnInitDone = False Then Return
         If RadioBoxSubmit.Checked = True Then
             Call m_kernel.PushUndoModifyObject(m_objwrp, False)
-            ' 1 is submit and 2 is reset, matching the test in FillFormFieldTab.
-            m_formfield.m_buttonaction = 1
+            m_formfield.m_buttonaction = FormFieldPropertyClass.EButtonAction.TYPE_SUBMIT
         End If
 
     End Sub
@@ -1421,7 +1420,7 @@ Catch_exception:
         If m_blnInitDone = False Then Return
         If RadioBoxReset.Checked = True Then
             Call m_kernel.PushUndoModifyObject(m_objwrp, False)
-            m_formfield.m_buttonaction = 2
+            m_formfield.m_buttonaction = FormFieldPropertyClass.EButtonAction.TYPE_RESET
         End If
 
     End Sub

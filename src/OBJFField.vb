@@ -503,14 +503,14 @@ Public Class OBJFField
             ' Every "}" is removed and the text trimmed, so item text loses its outer spaces. A
             ' "{" inside item text would shift the groups.
             Dim curindex As Integer = i * 3
-            Dim apparvar As String = items(curindex + 1).Replace("}", "").Trim()
+            Dim shownvalue As String = items(curindex + 1).Replace("}", "").Trim()
             associate = items(curindex + 2).Replace("}", "").Trim()
             ' Save writes selection as "1" or "0". VB converts a numeric string to Boolean by its
             ' value, so any non-zero value counts as selected.
             Dim selected As Boolean = CType(items(curindex + 3).Replace("}", "").Trim(), Boolean)
             Dim tmpobj As New CValue()
 
-            tmpobj.m_value = apparvar
+            tmpobj.m_value = shownvalue
             tmpobj.m_associatevalue = associate
             tmpobj.m_selected = selected
             m_ListValue(i) = tmpobj
